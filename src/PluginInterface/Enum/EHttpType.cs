@@ -1,0 +1,13 @@
+using System;
+
+namespace PluginInterface.Enum
+{
+    /// <summary>
+    /// Lowercase names match the URL scheme text.
+    /// </summary>
+    public enum EHttpType
+    {
+        http,
+        https
+    }
+}
