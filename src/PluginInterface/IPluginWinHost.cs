@@ -4,6 +4,7 @@ using System.Windows.Forms;
 using System.Globalization;
 using System.Collections.Specialized;
 using PMonitor.Core;
+using QuaveLio.PluginInterface;
 
 namespace PluginInterface
 {

@@ -31,12 +31,11 @@ namespace PluginInterface.Service
             Thread thread = new Thread(new ParameterizedThreadStart(TestConnect));
             thread.Start(socketConnVO);
 
-            // Join returns true when the thread ended in time, which also happens when Connect
-            // fails fast and the exception is swallowed.
-            bool isConn = thread.Join(new TimeSpan(0, 0, 0, 0, 300));
-            // Aborting the connect thread stops it from blocking past the timeout; the socket is
-            // not closed on this path.
+            // The thread ending in time is not enough: a refused connect ends it too.
+            bool isConn = thread.Join(new TimeSpan(0, 0, 0, 0, 300)) && TestSocket.Connected;
+            // Aborting the connect thread stops it from blocking past the timeout.
             if (thread.IsAlive) thread.Abort();
+            TestSocket.Close();
 
             return isConn;
         }
@@ -50,7 +49,6 @@ namespace PluginInterface.Service
             try
             {
                 socketConnVO.TestSocket.Connect(socketConnVO.HostEP);  
-                socketConnVO.TestSocket.Close();
             }
             catch (Exception)
             { }
