@@ -37,7 +37,7 @@ Namespace DRADEVIO.bt.psa.v2.Plugin.InterfaceDefine.Template
         Public Function Copy() As CIPv6FilteringCollection
             Dim objInfo As New CIPv6FilteringCollection()
             For index As Integer = 0 To Count - 1
-                objInfo.Add(Item(index))
+                objInfo.Add(Item(index).Copy())
             Next
             Return objInfo
         End Function

@@ -290,7 +290,7 @@ Namespace DRADEVIO.bt.psa.v2.Plugin.InterfaceDefine.Template
             Dim _Collection As New CWeeklyTimerCollection
 
             For _idx As Integer = 0 To Me.Count - 1
-                _Collection.Add(Me.Item(_idx))
+                _Collection.Add(Me.Item(_idx).Copy)
             Next
 
             Return _Collection

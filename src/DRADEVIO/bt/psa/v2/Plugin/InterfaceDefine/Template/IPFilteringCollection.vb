@@ -33,7 +33,7 @@ Namespace DRADEVIO.bt.psa.v2.Plugin.InterfaceDefine.Template
         Public Function Copy() As CIPFilteringCollection
             Dim objInfo As New CIPFilteringCollection()
             For index As Integer = 0 To Count - 1
-                objInfo.Add(Item(index))
+                objInfo.Add(Item(index).Copy())
             Next
             Return objInfo
         End Function
