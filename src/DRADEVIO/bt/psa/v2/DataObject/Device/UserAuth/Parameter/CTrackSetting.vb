@@ -1,7 +1,11 @@
+Imports System.Xml.Serialization
+
 Namespace DRADEVIO.bt.psa.v2.DataObject.Device.UserAuth.Parameter
     ''' <summary>
     ''' The settings of one account track.
+    ''' The V50 class of this name inherits it, so it has an XML namespace of its own.
     ''' </summary>
+    <XmlType(Namespace:="DataObject.Device.UserAuth")> _
     Public Class CTrackSetting
         Public Property TrackID() As String = ""
         Public Property TrackName() As String = ""
