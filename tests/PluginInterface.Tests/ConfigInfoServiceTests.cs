@@ -38,7 +38,7 @@ namespace PluginInterface.Tests
                 "<CommunicationUrl name=\"b\">http://127.0.0.1/b</CommunicationUrl>" +
                 "<LoginedUrl>in</LoginedUrl><PreLoginUrl>pre</PreLoginUrl>" +
                 "<IsNeedLogon>True</IsNeedLogon><IsShowPreLogon>false</IsShowPreLogon>" +
-                "<AllServer>" +
+                "<AllServer><!-- trade servers -->" +
                 "<Server num=\"1\"><ServerName> one </ServerName><IPAddress>127.0.0.1</IPAddress><Port>9001</Port><SafePort>9002</SafePort><HttpPort>9003</HttpPort></Server>" +
                 "<Server num=\"2\"><ServerName>two</ServerName><IPAddress>127.0.0.1</IPAddress><Port>x</Port></Server>" +
                 "<Server num=\"1\"><ServerName>three</ServerName></Server>" +

@@ -126,12 +126,13 @@ namespace PluginInterface.Service
             if (xnConfigInfo.SelectSingleNode("AllServer") != null)
             {
                 List<ServerInfoVO> serverInfoList;
-                // ChildNodes includes comments and text nodes, whose Attributes is null, so any
-                // non-element child under AllServer makes the "num" lookup throw.
+                // ChildNodes includes comments and text nodes, whose Attributes is null: only
+                // elements are read as servers.
                 XmlNodeList netList = xnConfigInfo.SelectSingleNode("AllServer").ChildNodes;
                 for (int i = 0; i < netList.Count; i++)
                 {
                     XmlNode node = netList[i];
+                    if (node.NodeType != XmlNodeType.Element) continue;
                     // Every server element needs a "num" attribute or the indexer returns null and
                     // .Value throws; a non-numeric num falls back to 0.
                     int num = ConvertType.StrToInt(node.Attributes["num"].Value, 0);
