@@ -95,6 +95,21 @@ Public Class TemplateTests
     End Sub
 
     <Fact>
+    Public Sub Collections_CompareAndFindTheirOwnKindOfTemplate()
+        Dim template As CTemplate = Fill(New CTemplate)
+        Dim ipv6 As New CIPv6FilteringCollection
+        ipv6.Add(template.IPv6FilteringTemplateList(0))
+        template.UserTemplateListV50.Add(New CUserSettingTemplateV50)
+
+        Assert.True(template.IPv6FilteringTemplateList.Equals(ipv6))
+        Assert.True(template.UserTemplateList.Equals(template.UserTemplateList))
+        Assert.True(template.UserTemplateListV50.Equals(template.UserTemplateListV50))
+        Assert.True(template.TrackTemplateList.Equals(template.TrackTemplateList))
+        Assert.True(template.TrackTemplateListV50.Equals(template.TrackTemplateListV50))
+        Assert.Equal(1, template.UserTemplateListV50.IndexOf(template.UserTemplateListV50(1)))
+    End Sub
+
+    <Fact>
     Public Sub GetNewAuthSettingTemplate_StartsFromTheFirstSystemTemplateOfTheSameMode()
         Dim template As New CTemplate
         template.AuthSettingTemplateList.Add(AuthTemplate("user's", "Device", "", False))

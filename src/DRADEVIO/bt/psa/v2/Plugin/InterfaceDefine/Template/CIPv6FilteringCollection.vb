@@ -41,7 +41,7 @@ Namespace DRADEVIO.bt.psa.v2.Plugin.InterfaceDefine.Template
             Next
             Return objInfo
         End Function
-        Public Overloads Function Equals(ByVal objInfo As CIPFilteringCollection) As Boolean
+        Public Overloads Function Equals(ByVal objInfo As CIPv6FilteringCollection) As Boolean
 
             If objInfo Is Nothing Then Return False
             If objInfo.Count <> Count Then Return False

@@ -103,7 +103,7 @@ Namespace DRADEVIO.bt.psa.v2.Plugin.InterfaceDefine.Template
         ''' <summary>
         ''' Compares item by item in order. Nothing or a different count gives False.
         ''' </summary>
-        Public Function Equals(ByVal objInfo As CAuthSettingCollection) As Boolean
+        Public Function Equals(ByVal objInfo As CTrackSettingTemplateCollection) As Boolean
             If objInfo Is Nothing Then
                 Return False
             End If
@@ -191,7 +191,7 @@ Namespace DRADEVIO.bt.psa.v2.Plugin.InterfaceDefine.Template
             Return _Collection
         End Function
 
-        Public Function Equals(ByVal objInfo As CAuthSettingCollectionV50) As Boolean
+        Public Function Equals(ByVal objInfo As CTrackSettingTemplateCollectionV50) As Boolean
             If objInfo Is Nothing Then
                 Return False
             End If

@@ -115,7 +115,7 @@ Namespace DRADEVIO.bt.psa.v2.Plugin.InterfaceDefine.Template
         ''' <summary>
         ''' Compares item by item in order. Nothing or a different count gives False.
         ''' </summary>
-        Public Function Equals(ByVal objInfo As CAuthSettingCollection) As Boolean
+        Public Function Equals(ByVal objInfo As CUserSettingTemplateCollection) As Boolean
             If objInfo Is Nothing Then
                 Return False
             End If
@@ -177,7 +177,7 @@ Namespace DRADEVIO.bt.psa.v2.Plugin.InterfaceDefine.Template
             Return (Me.List.Add(value))
         End Function
 
-        Public Function IndexOf(ByVal value As CUserSettingTemplate) As Integer
+        Public Function IndexOf(ByVal value As CUserSettingTemplateV50) As Integer
             Return (Me.List.IndexOf(value))
         End Function
 
@@ -203,7 +203,7 @@ Namespace DRADEVIO.bt.psa.v2.Plugin.InterfaceDefine.Template
             Return _Collection
         End Function
 
-        Public Function Equals(ByVal objInfo As CAuthSettingCollectionV50) As Boolean
+        Public Function Equals(ByVal objInfo As CUserSettingTemplateCollectionV50) As Boolean
             If objInfo Is Nothing Then
                 Return False
             End If
