@@ -15,6 +15,8 @@ namespace PluginInterface.Tests
         public RandSelectServiceTests()
         {
             listener.Start();
+            // A first connect on a cold runtime can outlast the 300 ms limit, so one is made here.
+            ConnectionService.TestServer(Answering("warm-up"));
         }
 
         public void Dispose()
