@@ -92,15 +92,13 @@ Namespace DRADEVIO.bt.psa.v2.Plugin.InterfaceDefine.DeviceManagement
         ''' dereferenced without a check.
         ''' </summary>
         Public Function Equals(ByVal objInfo As CAccessPermission) As Boolean
-            Dim objCompare As CAccessPermission = CType(objInfo, CAccessPermission)
             '==========================================================
 
-            If FunctionKind <> objCompare.FunctionKind Then Return False
+            If FunctionKind <> objInfo.FunctionKind Then Return False
             ' Equal only when both the function and the permission flag match.
-            If HavePermission.Equals(objCompare.HavePermission) = False Then Return False
+            If HavePermission.Equals(objInfo.HavePermission) = False Then Return False
 
             '==========================================================
-            objCompare = Nothing
             Return True
         End Function
 
@@ -178,13 +176,12 @@ Namespace DRADEVIO.bt.psa.v2.Plugin.InterfaceDefine.DeviceManagement
         ''' unequal. Nothing gives False.
         ''' </summary>
         Public Function Equals(ByVal objInfo As CAccessPermissionCollection) As Boolean
-            Dim objCompare As CAccessPermissionCollection = CType(objInfo, CAccessPermissionCollection)
-            If objCompare Is Nothing Then Return False
-            If objCompare.Count <> Count Then Return False
+            If objInfo Is Nothing Then Return False
+            If objInfo.Count <> Count Then Return False
 
             '==========================================================
             For i As Integer = 0 To Count - 1
-                If objCompare.Item(i).Equals(Item(i)) = False Then Return False
+                If objInfo.Item(i).Equals(Item(i)) = False Then Return False
             Next
             '==========================================================
             Return True
@@ -251,15 +248,13 @@ Namespace DRADEVIO.bt.psa.v2.Plugin.InterfaceDefine.DeviceManagement
         ''' not be Nothing.
         ''' </summary>
         Public Function Equals(ByVal objInfo As CAdminInfo) As Boolean
-            Dim objCompare As CAdminInfo = CType(objInfo, CAdminInfo)
             '==========================================================
 
-            If SavePassword.Equals(objCompare.SavePassword) = False Then Return False
+            If SavePassword.Equals(objInfo.SavePassword) = False Then Return False
 
-            If Password.Equals(objCompare.Password) = False Then Return False
+            If Password.Equals(objInfo.Password) = False Then Return False
 
             '==========================================================
-            objCompare = Nothing
             Return True
         End Function
 #End Region

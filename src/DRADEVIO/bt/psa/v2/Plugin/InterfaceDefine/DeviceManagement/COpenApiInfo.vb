@@ -22,8 +22,8 @@ Namespace DRADEVIO.bt.psa.v2.Plugin.InterfaceDefine.DeviceManagement
         Public Sub New()
             ' インスタンス初期化
             IsConnected = False
-            Port = CInt(50001)
-            SslPort = CInt(50003)
+            Port = 50001
+            SslPort = 50003
             OpenApiUserName = String.Empty
             OpenApiPassword = String.Empty
             SaveOpenApiUserPassword = False
