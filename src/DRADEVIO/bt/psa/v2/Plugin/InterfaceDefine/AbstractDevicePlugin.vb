@@ -150,8 +150,7 @@ Namespace DRADEVIO.bt.psa.v2.Plugin.InterfaceDefine
         Protected MustOverride Function GetDeviceInfoFormImpl() As Form
 
         Public Function GetDeviceInfoForm() As Form
-            Dim deviceInfoForm As Form = GetDeviceInfoFormImpl()
-            Return deviceInfoForm
+            Return GetDeviceInfoFormImpl()
         End Function
 
         Public MustOverride Function ConfirmAdmin(ByVal password As String, ByVal parentForm As Form) As Boolean

@@ -28,8 +28,7 @@ Namespace DRADEVIO.bt.psa.v2.Plugin.InterfaceDefine
         ''' made before a file is written return the same name.
         ''' </summary>
         Public Shared Function GetDeviceLocalFileName(ByVal dataFolderPath As String) As String
-            Dim pathWork As String = dataFolderPath
-            Dim dir As DirectoryInfo = New DirectoryInfo(pathWork)
+            Dim dir As DirectoryInfo = New DirectoryInfo(dataFolderPath)
             Dim fileNumMax As Integer = 0
             Dim fnWork As String
             Dim fiWork As FileInfo

@@ -61,8 +61,7 @@ Namespace DRADEVIO.bt.psa.v2.Plugin.InterfaceDefine.DeviceManagement
                 ' For local-file records, the stored address is hidden behind the localized
                 ' "localfile" text. The setter still writes the field, so the two can differ.
                 If Me.IsLocalFileManagement Then
-                    Dim key As String = "localfile"
-                    Return CResourceUtility.GetResourceMessage(key)
+                    Return CResourceUtility.GetResourceMessage("localfile")
                 End If
                 Return myHostAddress
             End Get
@@ -512,8 +511,7 @@ Namespace DRADEVIO.bt.psa.v2.Plugin.InterfaceDefine.DeviceManagement
         ''' </summary>
         ''' <returns> Device Management Info object </returns>
         Public Shared Function CreateInstance() As CDeviceManagementInfo
-            Dim objInfo As New CDeviceManagementInfo
-            Return objInfo
+            Return New CDeviceManagementInfo
         End Function
 
         ''' <summary>
@@ -571,7 +569,6 @@ Namespace DRADEVIO.bt.psa.v2.Plugin.InterfaceDefine.DeviceManagement
         End Sub
 
         Public Function IsLoadFunction(ByVal func As CEnumDefine.EFunction) As Boolean
-            Dim _bRet As Boolean
             Dim index As Integer
             ' This returns DoLoad of the first matching entry. If the function has no entry, it
             ' returns False.
@@ -582,7 +579,7 @@ Namespace DRADEVIO.bt.psa.v2.Plugin.InterfaceDefine.DeviceManagement
 
                 End If
             Next
-            Return _bRet
+            Return False
         End Function
 
         ''' <summary>

@@ -134,8 +134,6 @@ Namespace DRADEVIO.bt.psa.v2.Plugin.InterfaceDefine.DeviceManagement
         ''' <param name="_filePath">対象のコレクションが保存されたXmlのフルパス</param>
         Public Overloads Shared Function CreateInstance(ByVal _filePath As String, Optional ByVal onlyManagementTarget As Boolean = False) As CDeviceManagementInfoCollection
             Dim devList As New CDeviceManagementInfoCollection
-            Dim ave As New DateTime(0)
-            Dim today As DateTime = DateTime.Today
 
             If System.IO.File.Exists(_filePath) Then
                 Dim _cryptokey As String = KeyControl.GetCryptoKey

@@ -354,22 +354,22 @@ Namespace DRADEVIO.bt.psa.v2.Plugin.InterfaceDefine.Template
             ' Day entries are added in this order, Monday first. Seven entries are created.
             Dim weekNameList() As String = {"Mon", "Tue", "Wed", "Thu", "Fri", "Sat", "Sun"}
 
-            Dim items As New CWeeklyTimerTemplate
-            items.IsSystemTemplate = False
-            items.IsDefault = False
+            Dim newTemplate As New CWeeklyTimerTemplate
+            newTemplate.IsSystemTemplate = False
+            newTemplate.IsDefault = False
 
             ' Flags are stored as Boolean text ("True" or "False"), not as Boolean values.
-            items.Template.Enable = Boolean.FalseString
-            items.Template.Permission.FaxPrint = Boolean.TrueString
-            items.Template.Permission.PcPrint = Boolean.TrueString
+            newTemplate.Template.Enable = Boolean.FalseString
+            newTemplate.Template.Permission.FaxPrint = Boolean.TrueString
+            newTemplate.Template.Permission.PcPrint = Boolean.TrueString
 
             For idx As Integer = 0 To weekNameList.Length - 1
                 Dim weekly As New DRADEVIO.bt.psa.v2.DataObject.Device.AdminSetting.Permanent.Parameter.CWeeklyTimerSetting
                 weekly.Week = weekNameList(idx)
-                items.Template.WeeklyTimerSettingList.Add(weekly)
+                newTemplate.Template.WeeklyTimerSettingList.Add(weekly)
             Next
 
-            Return items
+            Return newTemplate
         End Function
     End Class
 
